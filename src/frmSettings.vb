@@ -24,7 +24,7 @@ Public Class frmSettings
         End If
         Dim fInfo As FileInfo
         Dim fileSize As String = ""
-        Dim dirInfo As DirectoryInfo = New DirectoryInfo(cThisApp.strAppDataPath & "\WAV")
+        Dim dirInfo As DirectoryInfo = New DirectoryInfo(cThisApp.strAppDataPath & "\Wav")
         Dim dirInf() As FileInfo = dirInfo.GetFiles("*.wav")
         For Each fInfo In dirInf
             Dim dbytes As Double = Math.Round(fInfo.Length / 1024)

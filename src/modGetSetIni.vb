@@ -19,7 +19,7 @@ Module modGetSetIni
             strTmp = .GetString("POP3", "AlarmSound", "")
             modPop.myServer.s_AlarmSound = strTmp
             If Not My.Computer.FileSystem.FileExists(PopAlert.Module1.cThisApp.strAppDataPath & "\Wav\" & modPop.myServer.s_AlarmSound) Then
-                For Each foundfile As String In My.Computer.FileSystem.GetFiles(PopAlert.Module1.cThisApp.strAppDataPath & "\WAV", FileIO.SearchOption.SearchTopLevelOnly, "*.wav")
+                For Each foundfile As String In My.Computer.FileSystem.GetFiles(PopAlert.Module1.cThisApp.strAppDataPath & "\Wav", FileIO.SearchOption.SearchTopLevelOnly, "*.wav")
 
                     System.Diagnostics.Debug.Print("File found   :" & foundfile)
                     modPop.myServer.s_AlarmSound = System.IO.Path.GetFileName(foundfile)

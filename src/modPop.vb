@@ -61,7 +61,7 @@ Module modPop
         End If
         ''
         Try
-            Server = New TcpClient(strHostname.Trim, 110)
+            Server = New TcpClient(strHostname.Trim, myServer.s_Port)
             NetStrm = Server.GetStream()
             RdStrm = New StreamReader(Server.GetStream())
             strReply = RdStrm.ReadLine
@@ -120,11 +120,10 @@ Module modPop
             ''assume no messages
             If IsLoginFailure(strReply) Then
                 strConnectError = "Invalid username, password"
-            Else
-                CloseConnection()
-                connect = -1
-                Exit Function
             End If
+            CloseConnection()
+            connect = -1
+            Exit Function
         End If
         ''
         ''get count
@@ -238,7 +237,7 @@ Module modPop
             ''reset, all is well
             blnAlert = False
             ni = frmMain.NotifyIcon1
-            ni.Text = cThisApp.strTitle & " : No messages" & vbCrLf & " for account " & myServer.s_User
+            ni.Text = Left(cThisApp.strTitle & " : No messages" & vbCrLf & " for account " & myServer.s_User, 63)
             ni.Visible = True
             yourAssembly = Reflection.Assembly.GetExecutingAssembly()
             ni.Icon = New Icon(yourAssembly.GetManifestResourceStream(frmMain.GetType, "pa_green.ico"))
