@@ -66,6 +66,7 @@ Module Module1
         With regKey
             strStoredPath = .GetValue(strUnqAppName, "")
         End With
+        regKey.Close()
         If LCase(strStoredPath) <> LCase(Application.ExecutablePath & " Boot") Then
             Return False
         Else
@@ -99,6 +100,7 @@ Module Module1
             Catch ex As Exception
                 ' Ignore errors, e.g. if the value did not exist
             End Try
+            regkey.Close()
         End If
     End Sub
 

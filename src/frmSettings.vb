@@ -50,11 +50,15 @@ Public Class frmSettings
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        ' An empty or non-numeric port keeps the dialog open, with nothing changed.
+        If Not IsNumeric(txtServerPort.Text) Then
+            txtServerPort.Focus()
+            txtServerPort.SelectAll()
+            Exit Sub
+        End If
         modPop.myServer.s_CheckInterval = Convert.ToInt32(nudInterval.Value)
         modPop.myServer.s_HostName = txtServerName.Text
         modPop.myServer.s_Password = txtPassword.Text
-        ' CInt throws on empty or non-numeric text; by then the interval, host and password above
-        ' are already changed, but nothing is saved yet.
         modPop.myServer.s_Port = CInt(txtServerPort.Text)
         modPop.myServer.s_User = txtUserName.Text
         modPop.myServer.s_AlarmSound = cmbWavFiles.SelectedItem.ToString()

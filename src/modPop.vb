@@ -1,12 +1,13 @@
 Imports System.Text
 Imports System.Net.Sockets
 Imports System.IO
+Imports System.Net.Security
 
 Module modPop
     Public sckState As POP_STATE
 #Region "Types"
     Private Server As TcpClient
-    Private NetStrm As NetworkStream
+    Private NetStrm As Stream
     Private RdStrm As StreamReader
     Public Structure SERVER_PROPERTIES
         Public s_HostName As String
@@ -72,102 +73,134 @@ Module modPop
                 ''did not login!!
                 ''assume no messages
                 strConnectError = "Connect failed, error = " & strReply
+                Server.Close()
                 connect = -1
                 Exit Function
             End If
+            ''
+            ''switch to TLS, so that user name and password are not sent in clear text
+            ''
+            strMessage = "STLS" & vbCrLf
+            strDialogText = strDialogText & " Send " & strMessage
+            bytSend = System.Text.Encoding.ASCII.GetBytes(strMessage.ToCharArray)
+            NetStrm.Write(bytSend, 0, bytSend.Length)
+            strReply = RdStrm.ReadLine
+            strDialogText = strDialogText & " : response STLS: " & strReply
+            If IsOK(strReply) Then
+                ''ok
+            Else
+                strConnectError = "No TLS (STLS) on pop3 server, error = " & strReply
+                Server.Close()
+                connect = -1
+                Exit Function
+            End If
+            Dim TlsStrm As New SslStream(Server.GetStream())
+            TlsStrm.AuthenticateAsClient(strHostname.Trim)
+            NetStrm = TlsStrm
+            RdStrm = New StreamReader(TlsStrm)
         Catch ex As Exception
-            ''no connection
+            ''no connection, or no TLS
             strConnectError = ex.Message
             strDialogText = strDialogText & " : failed, " & ex.Message
+            If Server IsNot Nothing Then Server.Close()
             connect = -1
             Exit Function
         End Try
-        ''
-        ''setup user
-        ''
-        strTmp = modPop.myServer.s_User
-        strMessage = "USER " & strTmp.Trim & vbCrLf
-        strDialogText = strDialogText & " Send " & strMessage
-        bytSend = System.Text.Encoding.ASCII.GetBytes(strMessage.ToCharArray)
-        NetStrm.Write(bytSend, 0, bytSend.Length)
-        Debug.Print("Available data : " & Server.Available)
-        strReply = RdStrm.ReadLine
-        strDialogText = strDialogText & " : response USER: " & strReply
-        If IsOK(strReply) Then
-            ''ok
-        Else
-            ''did not login!!
-            ''assume no messages
-            strConnectError = "Invalid user Name"
-            CloseConnection()
-            connect = -1
-            Exit Function
-        End If
-        ''
-        ''setup pass
-        ''
-        strTmp = modPop.myServer.s_Password
-        strMessage = "PASS " & strTmp & vbCrLf
-        strDialogText = strDialogText & " Send PASS ********" & vbCrLf
-        bytSend = System.Text.Encoding.ASCII.GetBytes(strMessage.ToCharArray)
-        NetStrm.Write(bytSend, 0, bytSend.Length)
-        strReply = RdStrm.ReadLine
-        strDialogText = strDialogText & " : response PASS: " & strReply
-        If IsOK(strReply) Then
-            ''ok
-        Else
-            ''did not login!!
-            ''assume no messages
-            If IsLoginFailure(strReply) Then
-                strConnectError = "Invalid username, password"
-            End If
-            CloseConnection()
-            connect = -1
-            Exit Function
-        End If
-        ''
-        ''get count
-        ''
-        strMessage = "STAT" & vbCrLf
-        strDialogText = strDialogText & " Send " & strMessage
-        bytSend = System.Text.Encoding.ASCII.GetBytes(strMessage.ToCharArray)
-        NetStrm.Write(bytSend, 0, bytSend.Length)
-        strReply = RdStrm.ReadLine
-        strDialogText = strDialogText & " : response: " & strReply
-        If IsOK(strReply) Then
-            Dim szTmp As String
-            Dim aryStrings() As String
-            szTmp = strReply
-            aryStrings = szTmp.Split(" ")
-            If aryStrings(1) = "" Then
-                intNumMessages = 0
-            Else
-                intNumMessages = CInt(aryStrings(1))
-            End If
-            connect = intNumMessages
-        Else
-            strConnectError = "could not perform STAT (2) on pop3 server."
-            CloseConnection()
-            connect = -1
-            Exit Function
-        End If
-        ''
-        ''close connection
-        ''
-        strMessage = "quit" & vbCrLf
-        strDialogText = strDialogText & " Send " & strMessage
-        bytSend = System.Text.Encoding.ASCII.GetBytes(strMessage.ToCharArray)
-        NetStrm.Write(bytSend, 0, bytSend.Length)
-        strReply = RdStrm.ReadLine
-        strDialogText = strDialogText & " : response: " & strReply
-        If IsOK(strReply) Then
+        Try
             ''
-        Else
-            strConnectError = "could not perform QUIT on pop3 server."
+            ''setup user
+            ''
+            strTmp = modPop.myServer.s_User
+            strMessage = "USER " & strTmp.Trim & vbCrLf
+            strDialogText = strDialogText & " Send " & strMessage
+            bytSend = System.Text.Encoding.ASCII.GetBytes(strMessage.ToCharArray)
+            NetStrm.Write(bytSend, 0, bytSend.Length)
+            Debug.Print("Available data : " & Server.Available)
+            strReply = RdStrm.ReadLine
+            strDialogText = strDialogText & " : response USER: " & strReply
+            If IsOK(strReply) Then
+                ''ok
+            Else
+                ''did not login!!
+                ''assume no messages
+                strConnectError = "Invalid user Name"
+                CloseConnection()
+                connect = -1
+                Exit Function
+            End If
+            ''
+            ''setup pass
+            ''
+            strTmp = modPop.myServer.s_Password
+            strMessage = "PASS " & strTmp & vbCrLf
+            strDialogText = strDialogText & " Send PASS ********" & vbCrLf
+            bytSend = System.Text.Encoding.ASCII.GetBytes(strMessage.ToCharArray)
+            NetStrm.Write(bytSend, 0, bytSend.Length)
+            strReply = RdStrm.ReadLine
+            strDialogText = strDialogText & " : response PASS: " & strReply
+            If IsOK(strReply) Then
+                ''ok
+            Else
+                ''did not login!!
+                ''assume no messages
+                If IsLoginFailure(strReply) Then
+                    strConnectError = "Invalid username, password"
+                End If
+                CloseConnection()
+                connect = -1
+                Exit Function
+            End If
+            ''
+            ''get count
+            ''
+            strMessage = "STAT" & vbCrLf
+            strDialogText = strDialogText & " Send " & strMessage
+            bytSend = System.Text.Encoding.ASCII.GetBytes(strMessage.ToCharArray)
+            NetStrm.Write(bytSend, 0, bytSend.Length)
+            strReply = RdStrm.ReadLine
+            strDialogText = strDialogText & " : response: " & strReply
+            If IsOK(strReply) Then
+                Dim szTmp As String
+                Dim aryStrings() As String
+                szTmp = strReply
+                aryStrings = szTmp.Split(" ")
+                If aryStrings(1) = "" Then
+                    intNumMessages = 0
+                Else
+                    intNumMessages = CInt(aryStrings(1))
+                End If
+                connect = intNumMessages
+            Else
+                strConnectError = "could not perform STAT (2) on pop3 server."
+                CloseConnection()
+                connect = -1
+                Exit Function
+            End If
+            ''
+            ''close connection
+            ''
+            strMessage = "quit" & vbCrLf
+            strDialogText = strDialogText & " Send " & strMessage
+            bytSend = System.Text.Encoding.ASCII.GetBytes(strMessage.ToCharArray)
+            NetStrm.Write(bytSend, 0, bytSend.Length)
+            strReply = RdStrm.ReadLine
+            strDialogText = strDialogText & " : response: " & strReply
+            If IsOK(strReply) Then
+                ''
+            Else
+                strConnectError = "could not perform QUIT on pop3 server."
+                CloseConnection()
+                connect = -1
+                Exit Function
+            End If
+            CloseConnection()
+        Catch ex As Exception
+            ''connection lost
+            strConnectError = ex.Message
+            strDialogText = strDialogText & " : failed, " & ex.Message
+            CloseConnection()
             connect = -1
-            Exit Function
-        End If
-        CloseConnection()
+        End Try
 
     End Function
     Private Sub CloseConnection()
@@ -221,6 +254,7 @@ Module modPop
             ni.Text = cThisApp.strTitle & " : " & intNumMsgs & " message(s)"
             ni.Visible = True
             yourAssembly = Reflection.Assembly.GetExecutingAssembly()
+            If ni.Icon IsNot Nothing Then ni.Icon.Dispose()
             ni.Icon = New Icon(yourAssembly.GetManifestResourceStream(frmMain.GetType, "pa_red.ico"))
             ni.BalloonTipIcon = ToolTipIcon.Warning
             ni.BalloonTipText = "There are " & intNumMsgs & " message(s)" & vbCrLf & " for account " & myServer.s_User
@@ -240,6 +274,7 @@ Module modPop
             ni.Text = Left(cThisApp.strTitle & " : No messages" & vbCrLf & " for account " & myServer.s_User, 63)
             ni.Visible = True
             yourAssembly = Reflection.Assembly.GetExecutingAssembly()
+            If ni.Icon IsNot Nothing Then ni.Icon.Dispose()
             ni.Icon = New Icon(yourAssembly.GetManifestResourceStream(frmMain.GetType, "pa_green.ico"))
             ni.BalloonTipIcon = ToolTipIcon.Info
             ni.BalloonTipText = "You have no messages" & vbCrLf & " for account " & myServer.s_User
@@ -262,6 +297,7 @@ Module modPop
         ni.Text = cThisApp.strTitle & " : Login failure, check settings"
         ni.Visible = True
         yourAssembly = Reflection.Assembly.GetExecutingAssembly()
+        If ni.Icon IsNot Nothing Then ni.Icon.Dispose()
         ni.Icon = New Icon(yourAssembly.GetManifestResourceStream(frmMain.GetType, "pa_yellow.ico"))
         ni.BalloonTipIcon = ToolTipIcon.Error
         ni.BalloonTipText = "Login failure, check settings" & vbCrLf & strConnectError

@@ -28,4 +28,16 @@ Public Class SettingsTests
         SettingsDialog.btnOK.PerformClick()
         Assert.False(GetRunAtStartup())
     End Sub
+
+    <Fact>
+    Public Sub SettingsOK_WithNonNumericPort_KeepsDialogAndChangesNothing()
+        MainForm()
+        SettingsDialog.Show()
+        SettingsDialog.txtServerName.Text = "pop.example.org"
+        SettingsDialog.txtServerPort.Text = "abc"
+        SettingsDialog.btnOK.PerformClick()
+        Assert.True(SettingsDialog.Visible)
+        Assert.Equal("localhost", myServer.s_HostName)
+        SettingsDialog.Close()
+    End Sub
 End Class
