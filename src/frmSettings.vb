@@ -7,9 +7,9 @@ Public Class frmSettings
         Close()
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         blnInFormSettings = True
-        Dim lngRegVal As Integer
+        Dim intWavIndex As Integer
         Me.Text = cThisApp.strTitle & ", Settings"
         txtServerName.Text = modPop.myServer.s_HostName
         txtServerPort.Text = modPop.myServer.s_Port
@@ -34,12 +34,12 @@ Public Class frmSettings
 
         ' FindString matches the first item that starts with the saved name, ignoring case, and
         ' returns -1 when none does.
-        lngRegVal = cmbWavFiles.FindString(modPop.myServer.s_AlarmSound)
-        If lngRegVal = -1 Then
+        intWavIndex = cmbWavFiles.FindString(modPop.myServer.s_AlarmSound)
+        If intWavIndex = -1 Then
             ' Needs at least one .wav file in the folder; with none, index 0 is out of range.
             cmbWavFiles.SelectedIndex = 0
         Else
-            cmbWavFiles.SelectedIndex = lngRegVal
+            cmbWavFiles.SelectedIndex = intWavIndex
         End If
 
 
