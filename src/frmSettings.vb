@@ -23,12 +23,9 @@ Public Class frmSettings
             chkStartAtLogon.Checked = False
         End If
         Dim fInfo As FileInfo
-        Dim fileSize As String = ""
         Dim dirInfo As DirectoryInfo = New DirectoryInfo(cThisApp.strAppDataPath & "\Wav")
         Dim dirInf() As FileInfo = dirInfo.GetFiles("*.wav")
         For Each fInfo In dirInf
-            Dim dbytes As Double = Math.Round(fInfo.Length / 1024)
-            fileSize = dbytes.ToString
             cmbWavFiles.Items.Add(fInfo.Name)
         Next
 

@@ -3,21 +3,14 @@ Option Explicit On
 Module modGetSetIni
     Public Sub loadini()
         Dim myIniFile As IniFile
-        Dim strTmp As String
         myIniFile = New IniFile(PopAlert.Module1.cThisApp.strIniFilePath)
         With myIniFile
-            strTmp = .GetString("POP3", "Hostname", "localhost")
-            modPop.myServer.s_HostName = strTmp
-            strTmp = .GetString("POP3", "Port", "110")
-            modPop.myServer.s_Port = Val(strTmp)
-            strTmp = .GetString("POP3", "Interval", "2")
-            modPop.myServer.s_CheckInterval = Val(strTmp)
-            strTmp = .GetString("POP3", "Username", "")
-            modPop.myServer.s_User = strTmp
-            strTmp = .GetString("POP3", "Password", "encrypted")
-            modPop.myServer.s_Password = DeCrypt(strTmp, "blablabla")
-            strTmp = .GetString("POP3", "AlarmSound", "")
-            modPop.myServer.s_AlarmSound = strTmp
+            modPop.myServer.s_HostName = .GetString("POP3", "Hostname", "localhost")
+            modPop.myServer.s_Port = Val(.GetString("POP3", "Port", "110"))
+            modPop.myServer.s_CheckInterval = Val(.GetString("POP3", "Interval", "2"))
+            modPop.myServer.s_User = .GetString("POP3", "Username", "")
+            modPop.myServer.s_Password = DeCrypt(.GetString("POP3", "Password", "encrypted"), "blablabla")
+            modPop.myServer.s_AlarmSound = .GetString("POP3", "AlarmSound", "")
             If Not My.Computer.FileSystem.FileExists(PopAlert.Module1.cThisApp.strAppDataPath & "\Wav\" & modPop.myServer.s_AlarmSound) Then
                 For Each foundfile As String In My.Computer.FileSystem.GetFiles(PopAlert.Module1.cThisApp.strAppDataPath & "\Wav", FileIO.SearchOption.SearchTopLevelOnly, "*.wav")
 

@@ -41,7 +41,6 @@ Module modPop
     Public strDialogText As String
 
     Public Function connect() As Integer
-        Dim strTmp As String
         Dim bytSend() As Byte
         Dim strMessage As String
         Dim strReply As String
@@ -110,8 +109,7 @@ Module modPop
             ''
             ''setup user
             ''
-            strTmp = modPop.myServer.s_User
-            strMessage = "USER " & strTmp.Trim & vbCrLf
+            strMessage = "USER " & modPop.myServer.s_User.Trim & vbCrLf
             strDialogText = strDialogText & " Send " & strMessage
             bytSend = System.Text.Encoding.ASCII.GetBytes(strMessage.ToCharArray)
             NetStrm.Write(bytSend, 0, bytSend.Length)
@@ -131,8 +129,7 @@ Module modPop
             ''
             ''setup pass
             ''
-            strTmp = modPop.myServer.s_Password
-            strMessage = "PASS " & strTmp & vbCrLf
+            strMessage = "PASS " & modPop.myServer.s_Password & vbCrLf
             strDialogText = strDialogText & " Send PASS ********" & vbCrLf
             bytSend = System.Text.Encoding.ASCII.GetBytes(strMessage.ToCharArray)
             NetStrm.Write(bytSend, 0, bytSend.Length)
@@ -160,10 +157,8 @@ Module modPop
             strReply = RdStrm.ReadLine
             strDialogText = strDialogText & " : response: " & strReply
             If IsOK(strReply) Then
-                Dim szTmp As String
                 Dim aryStrings() As String
-                szTmp = strReply
-                aryStrings = szTmp.Split(" ")
+                aryStrings = strReply.Split(" ")
                 If aryStrings(1) = "" Then
                     intNumMessages = 0
                 Else
